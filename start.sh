@@ -18,7 +18,7 @@ service postgresql start >/dev/null
 sql() { su postgres -c "psql -qtAc \"$1\""; }
 [ "$(sql "SELECT 1 FROM pg_roles WHERE rolname = 'emr'")" = 1 ] || sql "CREATE ROLE emr LOGIN PASSWORD 'emr'"
 [ "$(sql "SELECT 1 FROM pg_database WHERE datname = 'emr'")" = 1 ] || sql "CREATE DATABASE emr OWNER emr"
-PGPASSWORD=emr psql -q -h localhost -U emr -d emr -v ON_ERROR_STOP=1 -f db/schema.sql -f src/stubs/patients.sql
+PGPASSWORD=emr PGOPTIONS="-c client_min_messages=warning" psql -q -h localhost -U emr -d emr -v ON_ERROR_STOP=1 -f db/schema.sql -f src/stubs/patients.sql
 
 fastcgi-mono-server4 --applications=/:"$PWD/src" --socket=tcp:127.0.0.1:9000 >.run/fastcgi.log 2>&1 &
 echo $! >.run/fastcgi.pid
