@@ -251,6 +251,7 @@ Partial Class EMR_Infertilitysurgical
                     btnPrint.Visible = False
                 Else
                     Me.RunScript("ShowError('Error','Failed to save data.');disablecontrols();")
+                    Return False
                 End If
             Else
                 If InfertilityBLL.Update(InfertilityDto, OpConsultDto, InfertilityObstDto, InfertilitySemenDto, "SURG") Then
@@ -259,6 +260,7 @@ Partial Class EMR_Infertilitysurgical
                     btnPrint.Visible = False
                 Else
                     Me.RunScript("ShowError('Error','Failed to save data.');disablecontrols();")
+                    Return False
                 End If
             End If
             LoadData()
@@ -266,6 +268,7 @@ Partial Class EMR_Infertilitysurgical
             Return True
         Catch ex As Exception
             Gen.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            Me.RunScript("ShowError('Error','Failed to save data.');disablecontrols();")
             Return False
         Finally
             Me.RunScript("$('#btSave').removeAttr('disabled');")

@@ -114,7 +114,7 @@ Public Class PageTests
         Assert.Equal({"", "", "", ""}, {B.Value("txtrightoveryabnormal"), B.Value("selleftoverypco"), B.Value("selbaserightoverypco"), B.Value("txtbaseleftoveryabnormal")})
     End Sub
 
-    ' Saving again updates the visit's record; a stale form that would create a second record fails.
+    ' Saving again updates the visit's record; a stale form that would create a second record fails and keeps the user's edits.
     <Fact>
     Public Sub Save_Again_UpdatesTheSameRecord()
         Dim Url = PageUrl("P1001", NewVisit())
@@ -125,6 +125,8 @@ Public Class PageTests
         Assert.Contains("ShowSuccess();NextPage();", B.Html)
         Save(B, "hdnnew", "Y", "txthusage", "38")
         Assert.Contains("ShowError('Error','Failed to save data.')", B.Html)
+        Assert.DoesNotContain("ShowSuccess();", B.Html)
+        Assert.Equal("38", B.Value("txthusage"))
 
         B.Open(Url)
         Assert.Equal({"N", OpnKey, "37"}, {B.Value("hdnnew"), B.Value("hdnopnkey"), B.Value("txthusage")})
@@ -149,7 +151,7 @@ Public Class PageTests
         Dim Url = PageUrl("P1001", Visit, "2026-12-15")
         Dim B = OpenSignedIn(Url)
         Save(B, "txthusname", "Kumar Rao")
-        Assert.DoesNotContain("ShowSuccess();", B.Html)
+        Assert.Contains("ShowError('Error','Failed to save data.')", B.Html)
 
         B.Open(Url)
         Assert.Equal("Y", B.Value("hdnnew"))
