@@ -56,13 +56,13 @@ Partial Class EMR_Infertilitysurgical
         Dim InfertilityBLL As New InfertilityBLL
         Dim OpConsultBLL As New OpConsultBLL
         Dim Dt As DataTable = New DataTable
-        Dim Dt1 As DataTable = New DataTable
+        Dim ObstDt As DataTable = New DataTable
 
         Try
             OpConsultDto = OpConsultBLL.GetOpConsultation(Request("VisitNo"), Request("pt_no"), Request("DoCode"), "N")
             If OpConsultDto.OpnKey <> 0 Then
                 Dt = InfertilityBLL.GetInfertilityData(Request("pt_no"), Request("VisitNo"), OpConsultDto.OpnKey, Request("DoCode"))
-                Dt1 = InfertilityBLL.GetObst_Data(Request("pt_no"), Request("VisitNo"), OpConsultDto.OpnKey, Request("DoCode"))
+                ObstDt = InfertilityBLL.GetObst_Data(Request("pt_no"), Request("VisitNo"), OpConsultDto.OpnKey, Request("DoCode"))
 
                 If Dt.Rows.Count > 0 Then
                     btnPrint.Visible = False
@@ -148,7 +148,7 @@ Partial Class EMR_Infertilitysurgical
         Dim OpConsultBLL As New OpConsultBLL
         Dim OpConsultDto As New OpConsultDto
         Dim LapDt As DateTime
-        Dim DtWo As DateTime
+        Dim VisitDt As DateTime
 
 
         InfertilityObstDto = New List(Of InfertilityObstDto)
@@ -230,7 +230,7 @@ Partial Class EMR_Infertilitysurgical
 
             InfertilityDto.IFC_SURBSOTHER = txtbaseothers.Value
 
-            If Not Gen.ConvertToDate(Request("VisitDate"), DtWo, "dd/MM/yyyy") Then
+            If Not Gen.ConvertToDate(Request("VisitDate"), VisitDt, "dd/MM/yyyy") Then
                 Throw New Exception("Invalid Visit Date")
             End If
 
@@ -241,7 +241,7 @@ Partial Class EMR_Infertilitysurgical
             OpConsultDto.UserCode = Session("UserCode")
             OpConsultDto.VisitSlNo = Request("VisitNo")
             OpConsultDto.DoctorCode = Request("DoCode")
-            OpConsultDto.VisitDate = DtWo
+            OpConsultDto.VisitDate = VisitDt
 
             If hdnnew.Value = "Y" Then
                 If InfertilityBLL.Create(InfertilityDto, OpConsultDto, InfertilityObstDto, InfertilitySemenDto, "SURG") Then
