@@ -24,7 +24,7 @@ fastcgi-mono-server4 --applications=/:"$PWD/src" --socket=tcp:127.0.0.1:9000 >.r
 echo $! >.run/fastcgi.pid
 nginx -p "$PWD/" -c nginx.conf
 for i in $(seq 120); do
-    curl -s -o /dev/null http://127.0.0.1:8080/Infertilitysurgical.aspx && break
+    curl -sf -o /dev/null http://127.0.0.1:8080/Infertilitysurgical.aspx && break
     sleep 1
 done
 echo "Open http://127.0.0.1:8080/Infertilitysurgical.aspx?PT_NO=P1001&VisitNo=V1&DoCode=D01&VisitDate=15/12/2026"
